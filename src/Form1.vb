@@ -196,7 +196,7 @@ Public Class Form1
                     ' start 2, 4, 6, 8, 12, 14, 16, 18 above Prime(0).intMax. The same formula
                     ' gives 22 to 28 for workers 9 to 12 with step 30, and 32 to 38 for workers 13
                     ' to 16 with step 40.
-                    Prime(i).intStart = Prime(0).intMax + i * 2 + (i - 1) \ 4 * 2
+                    Prime(i).intStart = Prime(0).intMax + i * 2 + ((i - 1) \ 4) * 2
                     Prime(i).intStep = 20
                     t(i) = New Thread(AddressOf Prime(i).StartMulti)
                     t(i).IsBackground = True
@@ -232,7 +232,7 @@ Public Class Form1
                     Prime(i) = New clsPrime
                     Prime(i).intMax = max
                     Prime(i).intNextIndex = Prime(0).intNextIndex
-                    Prime(i).intStart = Prime(0).intMax + i * 2 + (i - 1) \ 4 * 2
+                    Prime(i).intStart = Prime(0).intMax + i * 2 + ((i - 1) \ 4) * 2
                     Prime(i).intStep = 30
                     t(i) = New Thread(AddressOf Prime(i).StartMulti)
                     t(i).IsBackground = True
@@ -268,7 +268,7 @@ Public Class Form1
                     Prime(i) = New clsPrime
                     Prime(i).intMax = max
                     Prime(i).intNextIndex = Prime(0).intNextIndex
-                    Prime(i).intStart = Prime(0).intMax + i * 2 + (i - 1) \ 4 * 2
+                    Prime(i).intStart = Prime(0).intMax + i * 2 + ((i - 1) \ 4) * 2
                     Prime(i).intStep = 40
                     t(i) = New Thread(AddressOf Prime(i).StartMulti)
                     t(i).IsBackground = True
