@@ -46,7 +46,7 @@ Public Class Form1
         lblCpu.Text = "CPU : " & strCpu
         intProcessors = Environment.ProcessorCount
         lblCore.Text = "CPUコア数 : " & intProcessors
-        ' Other core counts, including 12 and 16, leave the thread list unselected.
+        ' Other core counts, including 12 and 16, preselect one thread.
         Select Case intProcessors
             Case 2
                 cboThread.SelectedIndex = 1
@@ -54,6 +54,8 @@ Public Class Form1
                 cboThread.SelectedIndex = 2
             Case 8
                 cboThread.SelectedIndex = 3
+            Case Else
+                cboThread.SelectedIndex = 0
         End Select
         ' Index 4 is 100,000,000, the only limit that can be posted.
         cboMax.SelectedIndex = 4

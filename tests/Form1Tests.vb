@@ -34,6 +34,14 @@ Public Class Form1Tests
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
+    <Runtime.InteropServices.DllImport("libc")>
+    Private Shared Function sched_getaffinity(pid As Integer, size As IntPtr, mask As ULong()) As Integer
+    End Function
+
+    <Runtime.InteropServices.DllImport("libc")>
+    Private Shared Function sched_setaffinity(pid As Integer, size As IntPtr, mask As ULong()) As Integer
+    End Function
+
     <Fact>
     Public Sub StartShowsTheMachine()
         WithForm(
@@ -47,6 +55,23 @@ Public Class Form1Tests
                     Assert.Equal(Environment.ProcessorCount.ToString(), frm.cboThread.Text)
                 End If
             End Sub)
+        ' On one CPU, a core count the list has no case for, one thread is preselected and runs.
+        Dim pid = Process.GetCurrentProcess().Id
+        Dim cpus(15), oneCpu(15) As ULong
+        sched_getaffinity(pid, New IntPtr(128), cpus)
+        oneCpu(0) = cpus(0) And Not (cpus(0) - 1UL)
+        sched_setaffinity(pid, New IntPtr(128), oneCpu)
+        Try
+            WithForm(
+                Sub(frm, messages)
+                    Assert.Equal("CPUコア数 : 1", frm.lblCore.Text)
+                    frm.cboMax.SelectedItem = "10,000"
+                    frm.btnStart.PerformClick()
+                    Assert.StartsWith("10000までの計測が終わりました。" & vbCrLf & "スレッド数 : 1" & vbCrLf & "素数の数 : 1229", messages.Last())
+                End Sub)
+        Finally
+            sched_setaffinity(pid, New IntPtr(128), cpus)
+        End Try
     End Sub
 
     <Fact>
