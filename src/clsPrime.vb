@@ -10,16 +10,16 @@ Public Class clsPrime
 
     Function StartSingle()
 
-        Dim varGuess As Integer
+        Dim intGuess As Integer
         Dim intSquaredLastPrime As Integer
-        Dim intIsPrime As Boolean
+        Dim blnIsPrime As Boolean
         Dim intIndex1 As Integer
         Dim intIndex2 As Integer
 
         ' This overestimates how many primes there are. For 1000, it gives about 266 slots for 168
         ' primes.
-        varGuess = intMax / Math.Log(intMax) * 1.15 + 100
-        ReDim intMasterPrime(varGuess)
+        intGuess = intMax / Math.Log(intMax) * 1.15 + 100
+        ReDim intMasterPrime(intGuess)
 
         intMasterPrime(0) = 2
         intMasterPrime(1) = 3
@@ -28,20 +28,20 @@ Public Class clsPrime
         intPrimeCount = 1
         intNextIndex = 1
         intSquaredLastPrime = intMasterPrime(1) * intMasterPrime(1)
-        intIsPrime = True
+        blnIsPrime = True
 
         For intIndex1 = 5 To intMax Step 2
             For intIndex2 = 1 To intNextIndex
                 If (intIndex1 Mod intMasterPrime(intIndex2) = 0) Then
-                    intIsPrime = False
+                    blnIsPrime = False
                     Exit For
                 End If
             Next
-            If (intIsPrime = True) Then
+            If (blnIsPrime = True) Then
                 intPrimeCount += 1
                 intMasterPrime(intPrimeCount) = intIndex1
             Else
-                intIsPrime = True
+                blnIsPrime = True
             End If
             ' Next prime divisor p is added once the next candidate exceeds the square of the last
             ' one. So 9 adds 5, and 25 is then tested against 5.
@@ -58,16 +58,16 @@ Public Class clsPrime
 
     Public Function StartMultiBase() As Integer
 
-        Dim varGuess As Integer
+        Dim intGuess As Integer
         Dim intSquaredLastPrime As Integer
-        Dim intIsPrime As Boolean
+        Dim blnIsPrime As Boolean
         Dim intIndex1 As Integer
         Dim intTempMaxBoundary As Integer
         Dim intIncrement As Integer
         Dim intIndex2 As Integer
 
-        varGuess = intMasterPrimeMax / Math.Log(intMasterPrimeMax) * 1.15 + 100
-        ReDim intMasterPrime(varGuess)
+        intGuess = intMasterPrimeMax / Math.Log(intMasterPrimeMax) * 1.15 + 100
+        ReDim intMasterPrime(intGuess)
 
         intMasterPrime(0) = 2
         intMasterPrime(1) = 3
@@ -75,22 +75,22 @@ Public Class clsPrime
         intNextIndex = 1
         intSquaredLastPrime = intMasterPrime(1) * intMasterPrime(1)
 
-        intIsPrime = True
+        blnIsPrime = True
         intIndex1 = 3
         Do
             intIndex1 += 2
             For intIndex2 = 1 To intNextIndex
                 If (intIndex1 Mod intMasterPrime(intIndex2) = 0) Then
-                    intIsPrime = False
+                    blnIsPrime = False
                     Exit For
                 End If
             Next
-            If (intIsPrime = True) Then
+            If (blnIsPrime = True) Then
                 intPrimeCount += 1
                 intMasterPrime(intPrimeCount) = intIndex1
                 If (intIndex1 > intMasterPrimeMax) Then Exit Do
             Else
-                intIsPrime = True
+                blnIsPrime = True
             End If
             If (intIndex1 + 2 > intSquaredLastPrime) Then
                 intNextIndex += 1
@@ -110,15 +110,15 @@ Public Class clsPrime
             For intIndex1 = intTempMaxBoundary + 2 To intMax Step 2
                 For intIndex2 = 1 To intNextIndex
                     If (intIndex1 Mod intMasterPrime(intIndex2) = 0) Then
-                        intIsPrime = False
+                        blnIsPrime = False
                         Exit For
                     End If
                 Next
-                If (intIsPrime = True) Then
+                If (blnIsPrime = True) Then
                     intPrimeCount += 1
                     intMasterPrime(intPrimeCount) = intIndex1
                 Else
-                    intIsPrime = True
+                    blnIsPrime = True
                 End If
                 If (intIndex1 + 2 > intSquaredLastPrime) Then
                     intNextIndex += 1
@@ -139,14 +139,14 @@ Public Class clsPrime
 
     Function StartMulti()
 
-        Dim varGuess As Double
+        Dim dblGuess As Double
         Dim intSquaredLastPrime As Integer
-        Dim intIsPrime As Boolean
+        Dim blnIsPrime As Boolean
         Dim intIndex1 As Integer
         Dim intIndex2 As Integer
 
-        varGuess = intMax / Math.Log(intMax) * 1.2 + 100
-        ReDim intPrime(varGuess / (intThread * 0.5))
+        dblGuess = intMax / Math.Log(intMax) * 1.2 + 100
+        ReDim intPrime(dblGuess / (intThread * 0.5))
         intPrimeCount = 0
 
         ' The square is taken from the shared intNextIndex, which is advanced at most once here.
@@ -156,21 +156,21 @@ Public Class clsPrime
             intNextIndex += 1
             intSquaredLastPrime = intMasterPrime(intNextIndex) * intMasterPrime(intNextIndex)
         End If
-        intIsPrime = True
+        blnIsPrime = True
 
         ' Division starts at index 1 and skips 2, so intStart must be odd and intStep even.
         For intIndex1 = intStart To intMax Step intStep
             For intIndex2 = 1 To intNextIndex
                 If (intIndex1 Mod intMasterPrime(intIndex2) = 0) Then
-                    intIsPrime = False
+                    blnIsPrime = False
                     Exit For
                 End If
             Next
-            If (intIsPrime = True) Then
+            If (blnIsPrime = True) Then
                 intPrime(intPrimeCount) = intIndex1
                 intPrimeCount += 1
             Else
-                intIsPrime = True
+                blnIsPrime = True
             End If
             If (intIndex1 + intStep > intSquaredLastPrime) Then
                 intNextIndex += 1
