@@ -74,7 +74,7 @@ Public Class Form1
     ''' finishes.
     ''' </summary>
     Private Sub StartBench()
-        Dim i, j, c, max, k, intMasterPrimeMax As Integer
+        Dim i, j, c, max, intTime, intMasterPrimeMax As Integer
         Dim w As New Stopwatch()
         ' Slot 0 holds the base pass and slots 1 to 16 hold the workers, matching the largest
         ' choice in cboThread.
@@ -297,11 +297,11 @@ Public Class Form1
         End Select
 
         w.Stop()
-        k = w.ElapsedMilliseconds
+        intTime = w.ElapsedMilliseconds
         MsgBox(max & "までの計測が終わりました。" & vbCrLf & _
                "スレッド数 : " & intThread & vbCrLf & _
                "素数の数 : " & intMasterPrimeCount & vbCrLf & _
-               "計算時間 : " & k / 1000 & " 秒")
+               "計算時間 : " & intTime / 1000 & " 秒")
 
         For i = 0 To 16
             Prime(i) = Nothing
@@ -312,56 +312,56 @@ Public Class Form1
         Select Case max
             Case 10 * 1000
                 If strTime10K = "" Then
-                    strTime10K = k.ToString
-                    lbl10K.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
-                ElseIf CInt(strTime10K) > k Then
-                    strTime10K = k.ToString
-                    lbl10K.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
+                    strTime10K = intTime.ToString
+                    lbl10K.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
+                ElseIf CInt(strTime10K) > intTime Then
+                    strTime10K = intTime.ToString
+                    lbl10K.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
                 End If
             Case 100 * 1000
                 If strTime100K = "" Then
-                    strTime100K = k.ToString
-                    lbl100K.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
-                ElseIf CInt(strTime100K) > k Then
-                    strTime100K = k.ToString
-                    lbl100K.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
+                    strTime100K = intTime.ToString
+                    lbl100K.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
+                ElseIf CInt(strTime100K) > intTime Then
+                    strTime100K = intTime.ToString
+                    lbl100K.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
                 End If
             Case 1000 * 1000
                 If strTime1M = "" Then
-                    strTime1M = k.ToString
-                    lbl1M.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
-                ElseIf CInt(strTime1M) > k Then
-                    strTime1M = k.ToString
-                    lbl1M.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
+                    strTime1M = intTime.ToString
+                    lbl1M.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
+                ElseIf CInt(strTime1M) > intTime Then
+                    strTime1M = intTime.ToString
+                    lbl1M.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
                 End If
             Case 10 * 1000 * 1000
                 If strTime10M = "" Then
-                    strTime10M = k.ToString
-                    lbl10M.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
-                ElseIf CInt(strTime10M) > k Then
-                    strTime10M = k.ToString
-                    lbl10M.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
+                    strTime10M = intTime.ToString
+                    lbl10M.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
+                ElseIf CInt(strTime10M) > intTime Then
+                    strTime10M = intTime.ToString
+                    lbl10M.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
                 End If
             Case 100 * 1000 * 1000
                 If strTime100M = "" Then
-                    strTime100M = k.ToString
-                    lbl100M.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
+                    strTime100M = intTime.ToString
+                    lbl100M.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
                     ' Only the 100 million limit records its thread count and enables posting.
                     intThread100M = intThread
                     btnWeb.Enabled = True
-                ElseIf CInt(strTime100M) > k Then
-                    strTime100M = k.ToString
-                    lbl100M.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
+                ElseIf CInt(strTime100M) > intTime Then
+                    strTime100M = intTime.ToString
+                    lbl100M.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
                     intThread100M = intThread
                     btnWeb.Enabled = True
                 End If
             Case 1000 * 1000 * 1000
                 If strTime1T = "" Then
-                    strTime1T = k.ToString
-                    lbl1T.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
-                ElseIf CInt(strTime1T) > k Then
-                    strTime1T = k.ToString
-                    lbl1T.Text = k / 1000 & " 秒(" & intThread & "スレッド)"
+                    strTime1T = intTime.ToString
+                    lbl1T.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
+                ElseIf CInt(strTime1T) > intTime Then
+                    strTime1T = intTime.ToString
+                    lbl1T.Text = intTime / 1000 & " 秒(" & intThread & "スレッド)"
                 End If
         End Select
 
