@@ -395,12 +395,12 @@ Public Class Form1
         Dim enc As Encoding
         ' Shift_JIS also decodes the rank reply below.
         enc = Encoding.GetEncoding("Shift_JIS")
-        Dim writer As StreamReader
-        writer = New StreamReader(st, enc)
+        Dim reader As StreamReader
+        reader = New StreamReader(st, enc)
         Dim strResult As String
         Dim strData As String
-        strData = writer.ReadToEnd()
-        writer.Close()
+        strData = reader.ReadToEnd()
+        reader.Close()
         st.Close()
         ' Moves the last two characters of the downloaded token to the front before hashing, e.g.
         ' "abcdef" becomes "efabcd". The response must be at least two characters long, or
