@@ -431,7 +431,7 @@ Public Class Form1
         nvc.Add("r", "S")
         nvc.Add("u", strUser)
         ' The token is posted unrotated, next to its hash.
-        nvc.Add("t", strData.ToString)
+        nvc.Add("t", strData)
         nvc.Add("a", strHash.ToString.ToLower)
         ' Milliseconds become seconds, e.g. 12345 is sent as 12.345.
         nvc.Add("s", CInt(strTime100M) / 1000)
